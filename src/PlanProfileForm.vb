@@ -9,6 +9,9 @@ Public Class PlanProfileForm
 #Region "按钮一"
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If Not RegClass.AllowRun(allow) Then Exit Sub
+        Export()
+    End Sub
+    Private Sub Export()
         ' Val returns 0 for non-numeric text, so such input is also rejected. This check runs even
         ' when equal spacing is off.
         If Val(ComboBox1.Text) > 100 Or Val(ComboBox1.Text) < 0.001 Then
@@ -58,7 +61,8 @@ Public Class PlanProfileForm
         Dim ArrAgl As New ArrayList
         Dim ArrHeigLay As New ArrayList
         Dim ArrFrontLay As New ArrayList
-        Dim exsitSt As Double
+        ' Stations are kept only as far as the profile reaches along the centreline.
+        Dim exsitSt As Double = (polyLD.EndPoint.X - polyLD.StartPoint.X) / Hrate
         If CheckBox3.Checked Then            '保留原横纵线节点（禁用项）
             For i As Integer = 0 To polyc.NumberOfVertices - 1
                 Dim nowSt As Double = polyc.GetDistAtPoint(polyc.GetPoint3dAt(i))
@@ -70,13 +74,11 @@ Public Class PlanProfileForm
                 ' example, with Hrate 1, a vertex 250 units right of the profile start becomes
                 ' distance 250.
                 Dim nowSt = (pt.X - polyLD.StartPoint.X) / Hrate
-                ' Profile vertices beyond the centreline length end the loop. exsitSt is left at
-                ' the last profile distance inside the centreline, or stays 0 when none qualifies.
+                ' Profile vertices beyond the centreline length end the loop.
                 If nowSt < polyc.Length Then
                     If Not distsPL.Contains(nowSt) Then
                         distsPL.Add(nowSt)
                     End If
-                    exsitSt = nowSt
                 Else
                     Exit For
                 End If
