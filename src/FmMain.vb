@@ -1,19 +1,17 @@
 Imports Autodesk.AutoCAD.ApplicationServices
 Public Class FmMain
     ''' <summary>
-    ''' The panel is hidden while the tool runs and closed after it, so its ShowDialog returns and
-    ''' bim ends with the tool.
+    ''' Hiding the modal panel ends its ShowDialog once the tool returns, so bim ends with the
+    ''' tool.
     ''' </summary>
     Private Sub RunTool(ByVal dlg As Form)
         Me.Hide()
         Application.ShowModalDialog(dlg)
-        Me.Close()
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Me.Hide()
         Dim m As New Main()
         m.txdc()
-        Me.Close()
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         RunTool(New PlanProfileForm())
