@@ -66,10 +66,10 @@ Public Module TestSupport
     End Function
 
     ''' <summary>Calls a form's private method, as its button or the program would.</summary>
-    Public Sub Run(target As Object, method As String, ParamArray args As Object())
-        Dim m As MethodInfo = target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+    Public Sub Run(target As Object, method As String)
+        Dim m As MethodInfo = target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance)
         Try
-            m.Invoke(target, If(args.Length = 0 AndAlso m.GetParameters().Length = 2, New Object() {Nothing, EventArgs.Empty}, args))
+            m.Invoke(target, If(m.GetParameters().Length = 2, New Object() {Nothing, EventArgs.Empty}, Nothing))
         Catch ex As TargetInvocationException
             Throw ex.InnerException
         End Try

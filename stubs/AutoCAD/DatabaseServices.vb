@@ -10,14 +10,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     Public Enum OpenMode
         ForRead
         ForWrite
-        ForNotify
     End Enum
 
     Public Enum Intersect
         OnBothOperands
-        ExtendThis
         ExtendArgument
-        ExtendBoth
     End Enum
 
     Public Enum DxfCode
@@ -60,15 +57,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     End Class
 
     Public Class DBObject
-        Implements IDisposable
         Public ReadOnly Property ObjectId As ObjectId
             Get
                 Return If(Database Is Nothing, ObjectId.Null, New ObjectId(Me))
             End Get
         End Property
         Public Property Database As Database
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
     Public Class DBObjectCollection
@@ -76,7 +70,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     End Class
 
     Partial Public Class Database
-        Implements IDisposable
         Private ReadOnly blocks As New BlockTable()
         Private ReadOnly layers As New LayerTable()
         Public ReadOnly Property TransactionManager As New TransactionManager()
@@ -130,9 +123,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return blocks
             End Get
         End Property
-
-        Public Overloads Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
     Public Class TransactionManager

@@ -40,11 +40,6 @@ Namespace Autodesk.AutoCAD.EditorInput
         Friend Sub New(ids As ObjectId())
             Me.ids = ids
         End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return ids.Length
-            End Get
-        End Property
         Public Function GetObjectIds() As ObjectId()
             Return ids
         End Function

@@ -9,9 +9,6 @@ Namespace Autodesk.AutoCAD.Geometry
             Me.X = x
             Me.Y = y
         End Sub
-        Public Function GetDistanceTo(p As Point2d) As Double
-            Return Math.Sqrt((p.X - X) ^ 2 + (p.Y - Y) ^ 2)
-        End Function
     End Structure
 
     Public Structure Point3d
@@ -41,9 +38,6 @@ Namespace Autodesk.AutoCAD.Geometry
         End Function
         Public Overrides Function GetHashCode() As Integer
             Return 0
-        End Function
-        Public Overrides Function ToString() As String
-            Return "(" & X & "," & Y & "," & Z & ")"
         End Function
         Public Shared Operator =(a As Point3d, b As Point3d) As Boolean
             Return a.Equals(b)

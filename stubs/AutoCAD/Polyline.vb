@@ -245,7 +245,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
         Public Sub IntersectWith(entityPointer As Entity, intersectType As Intersect, points As Point3dCollection, thisGraphicSystemMarker As IntPtr, otherGraphicSystemMarker As IntPtr)
             Dim ln As Line = CType(entityPointer, Line)
-            Dim bounded As Boolean = intersectType = Intersect.OnBothOperands Or intersectType = Intersect.ExtendThis
+            Dim bounded As Boolean = intersectType = Intersect.OnBothOperands
             For Each seg As Segment In Segments()
                 For Each p As Point3d In seg.Intersections(ln.StartPoint, ln.EndPoint - ln.StartPoint, bounded)
                     If points.Count = 0 OrElse points(points.Count - 1) <> p Then points.Add(p)

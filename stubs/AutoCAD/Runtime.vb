@@ -14,7 +14,6 @@ Namespace Autodesk.AutoCAD.Runtime
     Public Enum ErrorStatus
         InvalidInput
         KeyNotFound
-        NoLayer
     End Enum
 
     Public Class Exception
