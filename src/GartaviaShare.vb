@@ -168,7 +168,7 @@ Public Class GartaviaShare
                 Dim ln As Line = ent
                 Dim ltr As LayerTableRecord = trans.GetObject(ln.LayerId, OpenMode.ForRead)
                 If Not ltr.IsOff Then
-                    lnArr.Add(ln)
+                    lnArr.Add(ln.Clone())
                 End If
             Next
             Return lnArr
@@ -192,7 +192,7 @@ Public Class GartaviaShare
         Using trans As Transaction = db.TransactionManager.StartTransaction()
             Dim ent As Entity = trans.GetObject(ids(0), OpenMode.ForRead)
             Dim pl As Polyline = ent
-            Return pl
+            Return pl.Clone()
         End Using
     End Function
     Public Shared Function SelLine(msg As String) As Line
@@ -212,7 +212,7 @@ Public Class GartaviaShare
         Using trans As Transaction = db.TransactionManager.StartTransaction()
             Dim ent As Entity = trans.GetObject(ids(0), OpenMode.ForRead)
             Dim ln As Line = ent
-            Return ln
+            Return ln.Clone()
         End Using
     End Function
     Public Shared Function SelLines(msg As String) As ArrayList
@@ -235,7 +235,7 @@ Public Class GartaviaShare
             For Each id As ObjectId In ids
                 Dim ent As Entity = trans.GetObject(id, OpenMode.ForRead)
                 Dim ln As Line = ent
-                lnArrz.Add(ln)
+                lnArrz.Add(ln.Clone())
             Next
             Return lnArrz
         End Using
@@ -259,7 +259,7 @@ Public Class GartaviaShare
             For Each id As ObjectId In ids
                 Dim ent As Entity = trans.GetObject(id, OpenMode.ForRead)
                 Dim crc As Circle = ent
-                crcArr.Add(crc)
+                crcArr.Add(crc.Clone())
             Next
             Return crcArr
         End Using

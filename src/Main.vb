@@ -94,7 +94,7 @@ Public Class Main
                         ' written as 5.
                         s = "Circle:" & circleEnt.Layer & ":" & System.Math.Round(circleEnt.Radius * 2, 4) & "," & System.Math.Round(circleEnt.Center.X, 4) & "," & System.Math.Round(circleEnt.Center.Y, 4) & "," & System.Math.Round(circleEnt.Center.Z, 4)
 
-                    ElseIf s_objtype = "BlockReference" Then
+                    ElseIf s_objtype = "BlockReference" Or s_objtype = "MInsertBlock" Then
                         Dim Block As BlockReference = ent
                         ' Blocks carry the block name where other records carry the layer, and
                         ' rotation is in radians.

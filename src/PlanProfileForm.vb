@@ -110,7 +110,7 @@ Public Class PlanProfileForm
                         ' A typed road station is converted to a centreline distance. For example,
                         ' start 1000 and input 1025.5 give 25.5.
                         Dim n = Val(s) - StartStAt
-                        If n < polyc.Length And Not distsPL.Contains(n) Then
+                        If n >= 0 And n < polyc.Length And Not distsPL.Contains(n) Then
                             distsPL.Add(n)
                         End If
                     End If
@@ -123,6 +123,7 @@ Public Class PlanProfileForm
                     Dim ln2 As New Line(New Point3d(ln.StartPoint.X, ln.StartPoint.Y, 0), New Point3d(ln.EndPoint.X, ln.EndPoint.Y, 0))
                     Dim poinC As New Point3dCollection
                     polyc.IntersectWith(ln2, Intersect.OnBothOperands, poinC, IntPtr.Zero, IntPtr.Zero)
+                    ln2.Dispose()
                     If poinC.Count > 0 Then
                         Dim dist As Double = polyc.GetDistAtPoint(poinC(0))
                         distsPL.Add(dist)
@@ -157,6 +158,7 @@ Public Class PlanProfileForm
                 ' With ExtendArgument the short vertical line is extended, so its -10 to 10 span
                 ' does not limit where it meets the profile.
                 polyLD.IntersectWith(txln, Intersect.ExtendArgument, interPO, IntPtr.Zero, IntPtr.Zero)
+                txln.Dispose()
                 ' Elevation is the profile rise divided by the Y scale, plus the start elevation.
                 ' For example, with Zrate 10, a rise of 35 and StartSt 7.4, the elevation is 3.5 +
                 ' 7.4 = 10.9.

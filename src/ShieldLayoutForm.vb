@@ -5,22 +5,26 @@ Public Class ShieldLayoutForm
     Private Sub ShieldLayoutForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' The form is hidden so the user can pick objects in the drawing. It is shown again with
-        ' inputs disabled so progress is visible.
+        ' The form is hidden so the user can pick objects in the drawing. It is shown again as it
+        ' was when a pick is cancelled or the profile is too short, else with inputs disabled so
+        ' progress is visible.
         Me.Hide()
         '获取平面轴线
         Dim pl As Polyline = GartaviaShare.SelPolyline("拾取盾构平面中心线")
         If pl Is Nothing Then
+            Me.Show()
             Exit Sub
         End If
         pl = GartaviaShare.RebuildPL(pl, "拾取盾构平面中心线起点")
         If pl Is Nothing Then
+            Me.Show()
             Exit Sub
         End If
 
         '获取纵断线
         Dim pl2 As Polyline = GartaviaShare.SelPolyline("拾取盾构纵断线")
         If pl2 Is Nothing Then
+            Me.Show()
             Exit Sub
         End If
 
@@ -29,6 +33,7 @@ Public Class ShieldLayoutForm
         ' because each plan distance maps to profile X by multiplying by that scale.
         If (pl2.EndPoint.X - pl2.StartPoint.X) / Val(TextBox2.Text) < pl.Length Then
             MessageBox.Show("纵断线范围比平面线短!")
+            Me.Show()
             Exit Sub
         End If
 
@@ -228,17 +233,18 @@ Public Class ShieldLayoutForm
                 Dim m_p2 As IntPtr
                 Dim pnts As New Point3dCollection
                 pl2.IntersectWith(line0, Intersect.ExtendArgument, pnts, m_p1, m_p2)
+                line0.Dispose()
                 Dim m3 As Point3d = pnts(0)
                 ' The drawn height above the profile start is divided by the Y scale. For example,
                 ' a 5-unit rise at scale 10 gives 0.5.
                 Dim z1 = (m3.Y - pl2.StartPoint.Y) / kmcj
                 z1 = Format(z1, "0.000")
                 pp = New Point3d(y0, z0, z1)
+                If pp.DistanceTo(p) < d Then
+                    d = pp.DistanceTo(p)
+                End If
             Catch ex As Autodesk.AutoCAD.Runtime.Exception
             End Try
-            If pp.DistanceTo(p) < d Then
-                d = pp.DistanceTo(p)
-            End If
             d1 = d1 + 0.001
         End While
 

@@ -15,21 +15,31 @@ Public Class PlanProfileFormTests
 
     <Fact>
     Public Sub PmzdWritesStationsWithOffsets()
-        Dim form As PlanProfileForm = OpenForm()
-        form.ComboBox3.SelectedIndex = 1
-        form.ComboBox4.SelectedIndex = 1
-        Picks("30,0", "0,0", "30,-5", "1070,511", "1050,490")
-        Dim shown = Dialogs(Sub() Run(form, "Export"))
-        form.Close()
-        Assert.Equal({"说明|已保存到桌面:  平面纵断 pmzd.txt"}, shown)
-        Dim rows As New List(Of String) From {"桩号	x	y	z	前进方向	edge	ground"}
-        For s As Integer = 0 To 100 Step 10
-            Dim xy As String = If(s <= 60, s & ".000	0.000", "60.000	" & (s - 60) & ".000")
-            Dim z As String = {"7.400", "8.102", "8.400", "8.400", "8.102", "7.400"}(Math.Max(0, s \ 10 - 5))
-            Dim profile As String = {"1000", "1702", "2000", "2000", "1702", ""}(Math.Max(0, s \ 10 - 5))
-            rows.Add(s & ".000	" & xy & "	" & z & "	" & If(s < 60, "0.000	5000", "1.571	10000") & "	" & profile)
+        For Each start As Integer In {0, 1000}
+            Dim form As PlanProfileForm = OpenForm()
+            form.ComboBox3.SelectedIndex = 1
+            form.ComboBox4.SelectedIndex = 1
+            ' The second run seeds only the centreline's ends, not its nodes, and is given a split
+            ' station before the road's start.
+            If start > 0 Then
+                form.CheckBox3.Checked = False
+                form.TextBox1.Text = start
+                form.CheckBox2.Checked = True
+                form.TextBox5.Text = "500"
+            End If
+            Picks("30,0", "0,0", "30,-5", "1070,511", "1050,490")
+            Dim shown = Dialogs(Sub() Run(form, "Export"))
+            form.Close()
+            Assert.Equal({"说明|已保存到桌面:  平面纵断 pmzd.txt"}, shown)
+            Dim rows As New List(Of String) From {"桩号	x	y	z	前进方向	edge	ground"}
+            For s As Integer = 0 To 100 Step 10
+                Dim xy As String = If(s <= 60, s & ".000	0.000", "60.000	" & (s - 60) & ".000")
+                Dim z As String = {"7.400", "8.102", "8.400", "8.400", "8.102", "7.400"}(Math.Max(0, s \ 10 - 5))
+                Dim profile As String = {"1000", "1702", "2000", "2000", "1702", ""}(Math.Max(0, s \ 10 - 5))
+                rows.Add(s + start & ".000	" & xy & "	" & z & "	" & If(s < 60, "0.000	5000", "1.571	10000") & "	" & profile)
+            Next
+            Assert.Equal(rows, ReadDesktop("平面纵断 pmzd.txt"))
         Next
-        Assert.Equal(rows, ReadDesktop("平面纵断 pmzd.txt"))
     End Sub
 
     <Fact>

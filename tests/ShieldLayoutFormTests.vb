@@ -1,6 +1,7 @@
 Public Class ShieldLayoutFormTests
 
-    Private Function Layout(profileEndX As String, ByRef shown As List(Of String)) As ShieldLayoutForm
+    ''' <summary>Runs the layout; returns whether the dialog is shown again afterwards.</summary>
+    Private Function Layout(profileEndX As String, ByRef shown As List(Of String)) As Boolean
         OpenDrawing("shield",
             "LWPOLYLINE|8|plan|90|2|10|0|20|0|10|20|20|0",
             "LWPOLYLINE|8|profile|90|2|10|0|20|100|10|" & profileEndX & "|20|100.6")
@@ -8,8 +9,8 @@ Public Class ShieldLayoutFormTests
         form.Show()
         Picks("10,0", "0,0", "10,100.2")
         shown = Dialogs(Sub() Run(form, "Button1_Click"))
+        Layout = form.Visible
         form.Close()
-        Return form
     End Function
 
     <Fact>
@@ -38,7 +39,7 @@ Public Class ShieldLayoutFormTests
     <Fact>
     Public Sub ShieldLayoutRefusesShortProfile()
         Dim shown As List(Of String) = Nothing
-        Layout("15", shown)
+        Assert.True(Layout("15", shown))
         Assert.Equal({"|纵断线范围比平面线短!"}, shown)
         Assert.Empty(Entities("LINE"))
         Assert.Empty(Directory.GetFiles(Desktop))

@@ -57,12 +57,15 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     End Class
 
     Public Class DBObject
+        Implements IDisposable
         Public ReadOnly Property ObjectId As ObjectId
             Get
                 Return If(Database Is Nothing, ObjectId.Null, New ObjectId(Me))
             End Get
         End Property
         Public Property Database As Database
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public Class DBObjectCollection
@@ -225,12 +228,14 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public MustOverride Sub TransformBy(transform As Matrix3d)
         Public Function GetTransformedCopy(transform As Matrix3d) As Entity
             Dim copy As Entity = Clone()
-            copy.Database = Nothing
             copy.TransformBy(transform)
             Return copy
         End Function
-        Protected Overridable Function Clone() As Entity
-            Return CType(MemberwiseClone(), Entity)
+        ''' <summary>A copy outside the drawing, readable after the transaction ends.</summary>
+        Public Overridable Function Clone() As Object
+            Dim copy As Entity = CType(MemberwiseClone(), Entity)
+            copy.Database = Nothing
+            Return copy
         End Function
         ''' <summary>How far a picked point lies from the entity, for selections.</summary>
         Friend MustOverride Function DistanceFrom(p As Point3d) As Double
@@ -368,6 +373,14 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Overrides Function DistanceFrom(p As Point3d) As Double
             Return p.DistanceTo(Position)
         End Function
+    End Class
+
+    ''' <summary>A block inserted as an array of rows and columns (an INSERT with counts).</summary>
+    Public Class MInsertBlock
+        Inherits BlockReference
+        Public Sub New(position As Point3d, blockTableRecord As ObjectId)
+            MyBase.New(position, blockTableRecord)
+        End Sub
     End Class
 
 End Namespace

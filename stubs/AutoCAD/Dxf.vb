@@ -1,6 +1,6 @@
 ' Stand-in for AutoCAD's DXF import (Database.DxfIn): reads an ASCII DXF's layers (name, colour; a
-' negative colour means off), block names, and the LINE, ARC, CIRCLE, LWPOLYLINE, INSERT and TEXT
-' entities of its ENTITIES section. Not AutoCAD; see README.md.
+' negative colour means off), block names, and the LINE, ARC, CIRCLE, LWPOLYLINE, INSERT (with row or
+' column counts, MInsertBlock) and TEXT entities of its ENTITIES section. Not AutoCAD; see README.md.
 Imports System.Globalization
 Imports System.IO
 Imports Autodesk.AutoCAD.Colors
@@ -57,9 +57,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                     Return New DBText With {.Position = p, .Height = Num(rec, 40), .TextString = Text(rec, 1), .Rotation = Num(rec, 50) * Math.PI / 180}
                 Case "INSERT"
                     If Not BlockTable.Has(Text(rec, 2)) Then BlockTable.Add(New BlockTableRecord With {.Name = Text(rec, 2)})
-                    Return New BlockReference(p, BlockTable(Text(rec, 2))) With {
-                        .ScaleFactors = New Scale3d(Num(rec, 41, 1), Num(rec, 42, 1), Num(rec, 43, 1)),
-                        .Rotation = Num(rec, 50) * Math.PI / 180}
+                    Dim ref As BlockReference = If(Num(rec, 70, 1) > 1 Or Num(rec, 71, 1) > 1, New MInsertBlock(p, BlockTable(Text(rec, 2))), New BlockReference(p, BlockTable(Text(rec, 2))))
+                    ref.ScaleFactors = New Scale3d(Num(rec, 41, 1), Num(rec, 42, 1), Num(rec, 43, 1))
+                    ref.Rotation = Num(rec, 50) * Math.PI / 180
+                    Return ref
                 Case "LWPOLYLINE"
                     Dim pl As New Polyline()
                     Dim x As Double

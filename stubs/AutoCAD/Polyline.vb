@@ -305,7 +305,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Overrides Sub TransformBy(transform As Matrix3d)
             points = points.ConvertAll(Function(p) New Point2d(p.X + transform.Translation.X, p.Y + transform.Translation.Y))
         End Sub
-        Protected Overrides Function Clone() As Entity
+        Public Overrides Function Clone() As Object
             Dim copy As Polyline = CType(MyBase.Clone(), Polyline)
             copy.points = New List(Of Point2d)(points)
             copy.bulges = New List(Of Double)(bulges)
