@@ -57,7 +57,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                     Return New DBText With {.Position = p, .Height = Num(rec, 40), .TextString = Text(rec, 1), .Rotation = Num(rec, 50) * Math.PI / 180}
                 Case "INSERT"
                     If Not BlockTable.Has(Text(rec, 2)) Then BlockTable.Add(New BlockTableRecord With {.Name = Text(rec, 2)})
-                    Dim ref As BlockReference = If(Num(rec, 70, 1) > 1 Or Num(rec, 71, 1) > 1, New MInsertBlock(p, BlockTable(Text(rec, 2))), New BlockReference(p, BlockTable(Text(rec, 2))))
+                    Dim block As ObjectId = BlockTable(Text(rec, 2))
+                    Dim ref As BlockReference = If(Num(rec, 70, 1) > 1 Or Num(rec, 71, 1) > 1, New MInsertBlock(p, block), New BlockReference(p, block))
                     ref.ScaleFactors = New Scale3d(Num(rec, 41, 1), Num(rec, 42, 1), Num(rec, 43, 1))
                     ref.Rotation = Num(rec, 50) * Math.PI / 180
                     Return ref
