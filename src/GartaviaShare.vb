@@ -11,11 +11,11 @@ Imports System.Text.RegularExpressions
 Imports Autodesk.AutoCAD.Colors
 
 Public Class GartaviaShare
-    Public Shared Function IsValidFileName(fileName As String) As Boolean
+    Public Shared Function IsInvalidFileName(fileName As String) As Boolean
         ' Returns True when the name contains at least one of the listed characters; a name with
         ' none of them gives False.
-        Dim trojanPattern As New Regex("[\\:{}[\]|;<>?`~]+")
-        Return trojanPattern.IsMatch(fileName)
+        Dim invalidChars As New Regex("[\\:{}[\]|;<>?`~]+")
+        Return invalidChars.IsMatch(fileName)
     End Function
     ''' <summary>
     ''' Builds one entry per segment, "x1,y1 x2,y2", joined by ";". Arc segments add a third point
@@ -39,7 +39,7 @@ Public Class GartaviaShare
             PT1Y = Math.Round(PT1Y, 4)
             PT2X = Math.Round(PT2X, 4)
             PT2Y = Math.Round(PT2Y, 4)
-            Dim Xem As String = PT1X & "," & PT1Y & " " & PT2X & "," & PT2Y
+            Dim segment As String = PT1X & "," & PT1Y & " " & PT2X & "," & PT2Y
             If pl.GetBulgeAt(i) <> 0 Then
                 ' The arc midpoint is taken by length along the curve, halfway between the
                 ' distances of its two vertices.
@@ -49,12 +49,12 @@ Public Class GartaviaShare
                 Dim MidY As Double = PTMid.Y
                 MidX = Math.Round(MidX, 4)
                 MidY = Math.Round(MidY, 4)
-                Xem = Xem & " " & MidX & "," & MidY
+                segment = segment & " " & MidX & "," & MidY
             End If
             If plData = "" Then
-                plData = Xem
+                plData = segment
             Else
-                plData = plData & ";" & Xem
+                plData = plData & ";" & segment
             End If
         Next
         Return plData
@@ -86,11 +86,11 @@ Public Class GartaviaShare
                     PT = pl.EndPoint
                 End If
             Else
-                Dim playerPos As Double() = SelPoint(msg)
-                If playerPos Is Nothing Then
+                Dim pickedPt As Double() = SelPoint(msg)
+                If pickedPt Is Nothing Then
                     Return Nothing
                 End If
-                PT = New Point3d(playerPos(0), playerPos(1), playerPos(2))
+                PT = New Point3d(pickedPt(0), pickedPt(1), pickedPt(2))
             End If
             ' Point equality uses the default geometry tolerance, so the pick has to land on the
             ' end within that tolerance.
@@ -132,9 +132,9 @@ Public Class GartaviaShare
     ''' cancel.
     ''' </summary>
     Public Shared Function SelPoint(msg As String) As Double()
-        Dim doc As Editor = Application.DocumentManager.MdiActiveDocument.Editor
+        Dim ed As Editor = Application.DocumentManager.MdiActiveDocument.Editor
         Dim opts As PromptPointOptions = New PromptPointOptions(msg)
-        Dim res As PromptPointResult = doc.GetPoint(opts)
+        Dim res As PromptPointResult = ed.GetPoint(opts)
         If res.Status = PromptStatus.OK Then
             Dim PT As Point3d = res.Value
             Dim valueArr(2) As Double

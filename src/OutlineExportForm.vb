@@ -3,8 +3,7 @@ Imports Autodesk.AutoCAD.Geometry
 Public Class OutlineExportForm
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim name As String = TextBox1.Text
-        ' IsValidFileName answers True for a name holding a character a file name can't.
-        If GartaviaShare.IsValidFileName(name) Then
+        If GartaviaShare.IsInvalidFileName(name) Then
             MessageBox.Show("轮廓名称不能含有特殊字符！", "警告")
             Exit Sub
         End If
