@@ -59,7 +59,6 @@ Public Class Edit
                 Exit Sub
             End If
 
-            Dim btr As BlockTableRecord = DirectCast(tr.GetObject(bt(blockName), OpenMode.ForRead, False), BlockTableRecord)
             Dim br As New BlockReference(point, bt(blockName))
             br.ScaleFactors = scale
             ' Rotation is in radians.

@@ -11,7 +11,7 @@ Imports Autodesk.AutoCAD.Geometry
 ''' </summary>
 Public Class ModelSpace
 
-    Public Shared Function AddLIne(startPt As Point3d, endPt As Point3d) As ObjectId
+    Public Shared Function AddLine(startPt As Point3d, endPt As Point3d) As ObjectId
         Dim lineObj As New Line(startPt, endPt)
         Dim id As ObjectId = AppendEntity(lineObj) '将实体添加到当前空间中
         Return id
@@ -109,7 +109,6 @@ Public Class ModelSpace
         Using trans As Transaction = db.TransactionManager.StartTransaction
             Dim bt As BlockTable = trans.GetObject(db.BlockTableId, OpenMode.ForRead)
             ' blockName must already be defined in the block table.
-            Dim btr As BlockTableRecord = trans.GetObject(bt(blockName), OpenMode.ForRead)
             Dim br As New BlockReference(point, bt(blockName))
             ' Unlike AppendEntity, the reference goes into the current space.
             Dim cs As BlockTableRecord = trans.GetObject(db.CurrentSpaceId, OpenMode.ForWrite)
@@ -127,7 +126,6 @@ Public Class ModelSpace
         ' only when a curve was appended.
         Dim bOut As Boolean = False
         Dim db As Database = HostApplicationServices.WorkingDatabase
-        Dim ed As Editor = Application.DocumentManager.MdiActiveDocument.Editor
 
         Using trans As Transaction = db.TransactionManager.StartTransaction
             Dim ent As Entity = trans.GetObject(id, OpenMode.ForRead)
@@ -155,13 +153,13 @@ Public Class ModelSpace
                 If areaOut1 >= area Then
                     ' AppendEntity starts a nested transaction, so the new polyline is final only
                     ' when the outer transaction commits below.
-                    Dim id1 As ObjectId = AppendEntity(offCurvesPline1)
+                    AppendEntity(offCurvesPline1)
                     bOut = True
                 End If
 
             Else
                 If areaOut2 >= area Then
-                    Dim id2 As ObjectId = AppendEntity(offCurvesPline2)
+                    AppendEntity(offCurvesPline2)
                     bOut = True
                 End If
 

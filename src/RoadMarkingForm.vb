@@ -23,7 +23,7 @@ Public Class RoadMarkingForm
                 Dim p2 As Point3d = pl.GetPointAtDist(d2)
                 Dim id As ObjectId
                 If pl.GetBulgeAt(i) = 0 Then
-                    id = ModelSpace.AddLIne(p1, p2)
+                    id = ModelSpace.AddLine(p1, p2)
                 Else
                     Dim seg As CircularArc2d = pl.GetArcSegment2dAt(i)
                     Dim c As New Point3d(seg.Center.X, seg.Center.Y, p1.Z)

@@ -183,7 +183,7 @@ Public Class ShieldLayoutForm
             ' Each record holds the ring start, the ring end, and the cumulative rotation,
             ' separated by tabs.
             datlist.Add(x0 & vbTab & y0 & vbTab & z0 & vbTab & x1 & vbTab & y1 & vbTab & z1 & vbTab & angles(i))
-            ModelSpace.AddLIne(m, m2)
+            ModelSpace.AddLine(m, m2)
         Next
         Me.Hide()
         Dim ss As String = HostApplicationServices.WorkingDatabase.Filename
