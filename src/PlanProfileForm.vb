@@ -62,7 +62,7 @@ Public Class PlanProfileForm
         Dim ArrHeigLay As New ArrayList
         Dim ArrFrontLay As New ArrayList
         ' Stations are kept only as far as the profile reaches along the centreline.
-        Dim exsitSt As Double = (polyLD.EndPoint.X - polyLD.StartPoint.X) / Hrate
+        Dim existSt As Double = (polyLD.EndPoint.X - polyLD.StartPoint.X) / Hrate
         If CheckBox3.Checked Then            '保留原横纵线节点（禁用项）
             For i As Integer = 0 To polyc.NumberOfVertices - 1
                 Dim nowSt As Double = polyc.GetDistAtPoint(polyc.GetPoint3dAt(i))
@@ -95,7 +95,7 @@ Public Class PlanProfileForm
             ' 10 with spacing 3 adds 3, 6 and 9.
             While SingleDist < polyc.Length
                 ' Contains compares doubles exactly, so near-equal distances are left for
-                ' Remove0_1notunique to drop.
+                ' RemoveCloseStations to drop.
                 If Not distsPL.Contains(SingleDist) Then
                     distsPL.Add(SingleDist)
                 End If
@@ -131,10 +131,10 @@ Public Class PlanProfileForm
                 Next
             End If
         End If
-        ' Remove0_1notunique compares each entry with the last kept one, so the list must be
+        ' RemoveCloseStations compares each entry with the last kept one, so the list must be
         ' ascending first.
         distsPL.Sort()
-        distsPL = Remove0_1notunique(distsPL, exsitSt)         '去除小于0.01且非唯一的点
+        distsPL = RemoveCloseStations(distsPL, existSt)         '去除小于0.01且非唯一的点
         For i As Integer = 0 To distsPL.Count - 1
             Dim thePoint = polyc.GetPointAtDist(distsPL(i))
             ' A station whose AutoCAD call throws is skipped and gets no output row.
@@ -152,8 +152,6 @@ Public Class PlanProfileForm
                 Dim pp As New Point3d(tx, -10, 0)
                 Dim lp As New Point3d(tx, 10, 0)
                 Dim txln As New Line(pp, lp)
-                Dim ptr1 As IntPtr = Nothing
-                Dim ptr2 As IntPtr = Nothing
                 Dim interPO As New Point3dCollection
                 ' With ExtendArgument the short vertical line is extended, so its -10 to 10 span
                 ' does not limit where it meets the profile.
@@ -223,17 +221,17 @@ Public Class PlanProfileForm
     ''' <summary>
     ''' 去除小于0.01且非唯一的点
     ''' </summary>
-    ''' <param name="ByRef_dists"></param>
+    ''' <param name="dists"></param>
     ''' <param name="existSt"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function Remove0_1notunique(ByVal ByRef_dists As ArrayList, existSt As Double) As ArrayList
+    Private Function RemoveCloseStations(ByVal dists As ArrayList, existSt As Double) As ArrayList
         Dim newArray As New ArrayList
         ' This expects a non-empty ascending list. The first entry is always kept.
-        Dim temp As Double = ByRef_dists(0)
+        Dim temp As Double = dists(0)
         newArray.Add(temp)
-        For i As Integer = 1 To ByRef_dists.Count - 1
-            Dim nextone As Double = ByRef_dists(i)
+        For i As Integer = 1 To dists.Count - 1
+            Dim nextone As Double = dists(i)
             ' An entry is kept only if it lies more than 0.01 beyond the last kept entry and not
             ' past existSt. For example, 0, 0.005, 3 with existSt 100 gives 0, 3.
             If nextone - temp > 0.01 And nextone <= existSt Then
@@ -254,7 +252,7 @@ Public Class PlanProfileForm
         allow = RegClass.expire(rg3ss3)
         If Not allow Then Panel1.Enabled = True
     End Sub
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub PlanProfileForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ComboBox1.SelectedIndex() = 2
         ComboBox3.SelectedIndex() = 0
         ComboBox4.SelectedIndex = 0
@@ -339,7 +337,7 @@ Public Class PlanProfileForm
                 Else
                     e.Handled = True
                 End If
-                If True Xor e.Handled Then
+                If Not e.Handled Then
                     e.Handled = False
                 Else
                     e.Handled = True
@@ -356,7 +354,7 @@ Public Class PlanProfileForm
             Else
                 e.Handled = True
             End If
-            If True Xor e.Handled Then
+            If Not e.Handled Then
                 e.Handled = False
             Else
                 e.Handled = True
@@ -372,7 +370,7 @@ Public Class PlanProfileForm
                 Else
                     e.Handled = True
                 End If
-                If True Xor e.Handled Then
+                If Not e.Handled Then
                     e.Handled = False
                 Else
                     e.Handled = True
