@@ -67,7 +67,7 @@ Public Class ShieldLayoutForm
         plist.Add(p0)
         plist_face.Add(p1)
         Dim p_angle As Double = 0 '切时适应角度
-        angles.Add(KdegreeChange(p_angle))
+        angles.Add(RadiansToDms(p_angle))
         Dim p2 As Point3d = p1
         ' The loop only ends when 计算坐标差 sets reachedLineEnd, which happens once a sampled
         ' centreline distance passes pl.Length.
@@ -79,10 +79,10 @@ Public Class ShieldLayoutForm
             Dim d As Double = 1000
             Dim a As Double = 0
             Dim m0 As Point3d = p2
-            Dim angle2 As Double = dChange("25°42′51.4″")
+            Dim angle2 As Double = DmsToRadians("25°42′51.4″")
             ' Any candidate whose cumulative rotation, taken modulo 2π, falls between 255° and
             ' 285° is skipped. The candidates are 77.14° apart, so at most one can be skipped.
-            If (p_angle + angle2) Mod (2 * PI) < dChange("255°0′0″") Or (p_angle + angle2) Mod (2 * PI) > dChange("285°0′0″") Then
+            If (p_angle + angle2) Mod (2 * PI) < DmsToRadians("255°0′0″") Or (p_angle + angle2) Mod (2 * PI) > DmsToRadians("285°0′0″") Then
                 vector3 = vector2.CrossProduct(Vector3d.ZAxis)
                 vector4 = vector2.RotateBy(angle, vector3)
                 vector5 = vector4.RotateBy(PI / 2 + p_angle + angle2, vector2)
@@ -96,8 +96,8 @@ Public Class ShieldLayoutForm
                     p2 = p1
                 End If
             End If
-            angle2 = dChange("102°51′25.7″")
-            If (p_angle + angle2) Mod (2 * PI) < dChange("255°0′0″") Or (p_angle + angle2) Mod (2 * PI) > dChange("285°0′0″") Then
+            angle2 = DmsToRadians("102°51′25.7″")
+            If (p_angle + angle2) Mod (2 * PI) < DmsToRadians("255°0′0″") Or (p_angle + angle2) Mod (2 * PI) > DmsToRadians("285°0′0″") Then
                 vector3 = vector2.CrossProduct(Vector3d.ZAxis)
                 vector4 = vector2.RotateBy(angle, vector3)
                 vector5 = vector4.RotateBy(PI / 2 + p_angle + angle2, vector2)
@@ -109,8 +109,8 @@ Public Class ShieldLayoutForm
                     p2 = p1
                 End If
             End If
-            angle2 = dChange("180°0′0″")
-            If (p_angle + angle2) Mod (2 * PI) < dChange("255°0′0″") Or (p_angle + angle2) Mod (2 * PI) > dChange("285°0′0″") Then
+            angle2 = DmsToRadians("180°0′0″")
+            If (p_angle + angle2) Mod (2 * PI) < DmsToRadians("255°0′0″") Or (p_angle + angle2) Mod (2 * PI) > DmsToRadians("285°0′0″") Then
                 vector3 = vector2.CrossProduct(Vector3d.ZAxis)
                 vector4 = vector2.RotateBy(angle, vector3)
                 vector5 = vector4.RotateBy(PI / 2 + p_angle + angle2, vector2)
@@ -122,8 +122,8 @@ Public Class ShieldLayoutForm
                     p2 = p1
                 End If
             End If
-            angle2 = dChange("257°8′34.3″")
-            If (p_angle + angle2) Mod (2 * PI) < dChange("255°0′0″") Or (p_angle + angle2) Mod (2 * PI) > dChange("285°0′0″") Then
+            angle2 = DmsToRadians("257°8′34.3″")
+            If (p_angle + angle2) Mod (2 * PI) < DmsToRadians("255°0′0″") Or (p_angle + angle2) Mod (2 * PI) > DmsToRadians("285°0′0″") Then
                 vector3 = vector2.CrossProduct(Vector3d.ZAxis)
                 vector4 = vector2.RotateBy(angle, vector3)
                 vector5 = vector4.RotateBy(PI / 2 + p_angle + angle2, vector2)
@@ -135,8 +135,8 @@ Public Class ShieldLayoutForm
                     p2 = p1
                 End If
             End If
-            angle2 = dChange("334°17′8.6″")
-            If (p_angle + angle2) Mod (2 * PI) < dChange("255°0′0″") Or (p_angle + angle2) Mod (2 * PI) > dChange("285°0′0″") Then
+            angle2 = DmsToRadians("334°17′8.6″")
+            If (p_angle + angle2) Mod (2 * PI) < DmsToRadians("255°0′0″") Or (p_angle + angle2) Mod (2 * PI) > DmsToRadians("285°0′0″") Then
                 vector3 = vector2.CrossProduct(Vector3d.ZAxis)
                 vector4 = vector2.RotateBy(angle, vector3)
                 vector5 = vector4.RotateBy(PI / 2 + p_angle + angle2, vector2)
@@ -159,7 +159,7 @@ Public Class ShieldLayoutForm
             plist_face.Add(p2)
             ' This keeps the cumulative rotation within [0, 2π).
             p_angle = (p_angle + a) Mod (2 * PI)
-            angles.Add(KdegreeChange(p_angle))
+            angles.Add(RadiansToDms(p_angle))
         End While
 
         Dim datlist As New ArrayList
@@ -252,7 +252,7 @@ Public Class ShieldLayoutForm
     End Function
 
 
-    Private Function dChange(ByVal s As String) As Double
+    Private Function DmsToRadians(ByVal s As String) As Double
         '度分秒变换为弧度的转换程序
         Dim d As Double
         ' This parses "D°M′S″". For example, "25°42′51.4″" gives 25 + 42/60 + 51.4/3600 =
@@ -263,7 +263,7 @@ Public Class ShieldLayoutForm
         d = PI * d / 180
         Return d
     End Function
-    Private Function KdegreeChange(ByVal a As Double) As String
+    Private Function RadiansToDms(ByVal a As Double) As String
         '弧度变换为度分秒
         a = a * 180 / PI
         Dim s As String
@@ -296,7 +296,7 @@ Public Class ShieldLayoutForm
                         If b Then
                             e.Handled = True
                         Else
-                            If Char.IsDigit(e.KeyChar) Or e.KeyChar = Chr(&H8) Then
+                            If Char.IsDigit(e.KeyChar) Or e.KeyChar = ControlChars.Back Then
                                 '输入数值
                             ElseIf e.KeyChar = "-" Then
                                 '输入负号
@@ -318,7 +318,7 @@ Public Class ShieldLayoutForm
                 If b Then
                     e.Handled = True
                 Else
-                    If Char.IsDigit(e.KeyChar) Or e.KeyChar = Chr(&H8) Then
+                    If Char.IsDigit(e.KeyChar) Or e.KeyChar = ControlChars.Back Then
                     ElseIf e.KeyChar = "." Then
                     Else
                         e.Handled = True
