@@ -14,7 +14,7 @@ Public Class Main
     End Sub
 
     <CommandMethod("bimreg")>
-    Public Sub dbreg()
+    Public Sub bimreg()
         Dim dlg As New FmReg()
         Application.ShowModalDialog(dlg)
     End Sub
